@@ -1,0 +1,10 @@
+Imports Microsoft
+Namespace Constants
+''' <summary>
+''' Adds no topics of its own; every event topic comes from the shared base class.
+''' </summary>
+Public Class EventTopicNames
+    Inherits TALMEBEX.Infrastructure.Interface.Constants.EventTopicNames
+
+End Class
+End Namespace
