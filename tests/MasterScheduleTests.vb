@@ -1,3 +1,4 @@
+Imports Stubs.SchedulerService
 Imports TALMEBEX.Services.SystemAdministration.BusinessObjects
 Imports Xunit
 
@@ -40,6 +41,16 @@ Public Class MasterScheduleTests
 
         Assert.Equal(january.Id, Assert.Single(read.MasterScheduleList).Id)
         Assert.Equal(inJanuary.ID, Assert.Single(read.AppointmentList).ID)
+    End Sub
+
+    <Fact>
+    Public Sub AServiceFaultReachesTheCallerWithItsMessagesAndErrorID()
+        Dim proxy = Shell.ProxyOf(Shell.Start())
+
+        Dim fault = Assert.Throws(Of Exception)(Sub() proxy.GetSchedulerMasterScheduleByClinicIDAndDateRange(_clinic, #1/31/2027#, #1/1/2027#))
+
+        Assert.Matches("^The date range is not valid\r\nStartDate .+ is after EndDate .+\.$", fault.Message)
+        Assert.Equal(SystemAdminSchedulerService.InvalidDateRangeErrorId, CInt(fault.Data("ErrorID")))
     End Sub
 
     <Fact>

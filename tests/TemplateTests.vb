@@ -25,6 +25,16 @@ Public Class TemplateTests
     End Sub
 
     <Fact>
+    Public Sub ReadsOneTemplateByItsID()
+        Dim weekday As New TemplateSchedule With {.Id = Guid.NewGuid(), .Name = "Weekday"}
+        Hold(weekday, New TemplateSchedule With {.Id = Guid.NewGuid(), .Name = "Weekend"})
+
+        Dim read = Shell.ProxyOf(Shell.Start()).GetSchedulerTemplateByTemplateID(weekday.Id)
+
+        Assert.Equal(weekday.Id, Assert.Single(read.TemplateScheduleList).Id)
+    End Sub
+
+    <Fact>
     Public Sub SavesAClinicsTemplates()
         Dim weekday As New TemplateSchedule With {.Id = Guid.NewGuid(), .Name = "Weekday"}
 
@@ -32,6 +42,18 @@ Public Class TemplateTests
 
         Dim heldNow = _shell.Service.GetSchedulerTemplatesByClinicID(Guid.NewGuid(), _clinic)
         Assert.Equal(weekday.Id, Assert.Single(heldNow.TemplateScheduleList).Id)
+    End Sub
+
+    <Fact>
+    Public Sub SavesOneTemplateByItsID()
+        Dim id As Guid = Guid.NewGuid()
+        Hold(New TemplateSchedule With {.Id = id, .Name = "Weekday"})
+        Dim renamed As New TemplateSchedule With {.Id = id, .Name = "Short weekday"}
+
+        Shell.ProxyOf(Shell.Start()).SaveTemplateByTemplateID(id, New TemplateDataSetEntity With {.TemplateScheduleList = {renamed}})
+
+        Dim heldNow = _shell.Service.GetSchedulerTemplatesByClinicID(Guid.NewGuid(), _clinic)
+        Assert.Equal("Short weekday", Assert.Single(heldNow.TemplateScheduleList).Name)
     End Sub
 
 End Class

@@ -158,7 +158,7 @@ Public Class SystemAdminSchedulerProxyService
             ' Example: message "Save failed", detail "Row invalid" and Exceptions {"A", "B"} give
             ' "Save failed", "Row invalid", "A", "B" separated by vbCrLf.
             Dim localizedExMsg As String = ex.Message & vbCrLf & ex.Detail.Message
-            For Each innerMsg As String In ex.Detail.Exceptions
+            For Each innerMsg As String In If(ex.Detail.Exceptions, {})
                 localizedExMsg = localizedExMsg & vbCrLf & innerMsg
             Next
             ' Caps the message at 2000 characters. A 2500-character text keeps its first 2000, and
@@ -584,7 +584,7 @@ Public Class SystemAdminSchedulerProxyService
             If Me._workitem.Items.Contains("SessionID") Then
                 sessionID = Me._workitem.Items.Get(Of Guid)("SessionID")
             End If
-            templateDS = objClient.GetSchedulerTemplatesByClinicID(sessionID, TemplateID)
+            templateDS = objClient.GetSchedulerTemplateByTemplateID(sessionID, TemplateID)
             objClient.Close()
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
@@ -990,7 +990,7 @@ Public Class SystemAdminSchedulerProxyService
                     End If
                 End If
             End If
-            ds = objClient.SaveTemplateByClinicID(templateID, entity)
+            ds = objClient.SaveTemplateByTemplateID(templateID, entity)
             objClient.Close()
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
