@@ -16,18 +16,35 @@ Public Class Shell
     Implements IDisposable
 
     Private ReadOnly _services As New Dictionary(Of String, SystemAdminSchedulerService)()
-    Private ReadOnly _hosts As New List(Of ServiceHost)()
+    Private ReadOnly _addresses As New Dictionary(Of String, Uri)()
+    Private ReadOnly _hosts As New Dictionary(Of String, ServiceHost)()
 
     Public Sub New()
         Dim client = CType(ConfigurationManager.GetSection("system.serviceModel/client"), ClientSection)
         For Each endpoint As ChannelEndpointElement In client.Endpoints
-            Dim service As New SystemAdminSchedulerService()
-            Dim host As New ServiceHost(service, endpoint.Address)
-            host.AddServiceEndpoint(GetType(ISystemAdminSchedulerService), New BasicHttpBinding(), "")
-            host.Open()
-            _services.Add(endpoint.Name, service)
-            _hosts.Add(host)
+            _services.Add(endpoint.Name, New SystemAdminSchedulerService())
+            _addresses.Add(endpoint.Name, endpoint.Address)
+            Host(endpoint.Name)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Hosts the endpoint's stand-in service on its address, unless it is hosted already.
+    ''' </summary>
+    Public Sub Host(ByVal endpointName As String)
+        If _hosts.ContainsKey(endpointName) Then Return
+        Dim serviceHost As New ServiceHost(_services(endpointName), _addresses(endpointName))
+        serviceHost.AddServiceEndpoint(GetType(ISystemAdminSchedulerService), New BasicHttpBinding(), "")
+        serviceHost.Open()
+        _hosts.Add(endpointName, serviceHost)
+    End Sub
+
+    ''' <summary>
+    ''' Frees the endpoint's port until Host is called again.
+    ''' </summary>
+    Public Sub Unhost(ByVal endpointName As String)
+        _hosts(endpointName).Close()
+        _hosts.Remove(endpointName)
     End Sub
 
     ''' <summary>
@@ -63,7 +80,7 @@ Public Class Shell
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each host As ServiceHost In _hosts
+        For Each host As ServiceHost In _hosts.Values
             host.Close()
         Next
     End Sub
