@@ -262,6 +262,8 @@ Public Class SystemAdminSchedulerProxyService
             ' Close is inside the Try. A timeout or communication failure while closing is handled
             ' like a failed call, and the operation is sent again.
             objClient.Close()
+            ' A call that succeeds ends any run of timeouts, so the next timeout counts from 0.
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 ' Abort rather than Close, because Close on a faulted channel throws
@@ -364,6 +366,7 @@ Public Class SystemAdminSchedulerProxyService
             objClient.InnerChannel.OperationTimeout = System.TimeSpan.FromMinutes(5)
             masterScheduleDS = objClient.GetSchedulerMasterScheduleByClinicID(sessionID, ClinicID)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -442,6 +445,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             masterScheduleDS = objClient.GetSchedulerMasterScheduleByClinicIDAndDateRange(sessionID, ClinicID, startDate, endDate)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -516,6 +520,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             templateDS = objClient.GetSchedulerTemplatesByClinicID(sessionID, ClinicID)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -586,6 +591,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             templateDS = objClient.GetSchedulerTemplateByTemplateID(sessionID, TemplateID)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -659,6 +665,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             ds = objClient.GetProcessingStandards(sessionID)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -741,6 +748,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             ds = objClient.SaveWICAppointmentDetails(entity)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -830,6 +838,7 @@ Public Class SystemAdminSchedulerProxyService
             objClient.InnerChannel.OperationTimeout = System.TimeSpan.FromMinutes(5)
             masterScheduleDS = objClient.SaveMasterScheduleByClinicID(ClinicID, entity)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -913,6 +922,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             ds = objClient.SaveTemplateByClinicID(ClinicID, entity)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -992,6 +1002,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             ds = objClient.SaveTemplateByTemplateID(templateID, entity)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -1075,6 +1086,7 @@ Public Class SystemAdminSchedulerProxyService
             End If
             ds = objClient.SaveProcessingStandards(entity)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
@@ -1160,6 +1172,7 @@ Public Class SystemAdminSchedulerProxyService
             ' method takes the entity second. Keep the order right when changing either signature.
             masterScheduleDS = objClient.SaveMasterScheduleByClinicIDAndDateRange(ClinicID, startdate, enddate, entity)
             objClient.Close()
+            _timesTried = 0
         Catch ex As System.TimeoutException
             If objClient IsNot Nothing Then
                 objClient.Abort()
