@@ -1,4 +1,3 @@
-Imports Microsoft
 Namespace Constants
 ''' <summary>
 ''' Adds no topics of its own; every event topic comes from the shared base class.

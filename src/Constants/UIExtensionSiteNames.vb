@@ -1,4 +1,3 @@
-Imports Microsoft
 Namespace Constants
 ''' <summary>
 ''' Adds no names of its own; every extension site comes from the shared base class.

@@ -1,15 +1,10 @@
 Imports System
-Imports System.Security.Cryptography
 Imports System.ServiceModel
 Imports TALMEBEX.Services.SystemAdministration.BusinessObjects
-Imports System.Security.Cryptography.X509Certificates
-Imports System.ServiceModel.Description
 Imports TALMEBEX.Services.Base.BusinessObjects
-Imports TALMEBEX.Infrastructure.Interface.InfrastructureInterfaces
 Imports Microsoft.Practices.CompositeUI
 Imports Microsoft.Practices.CompositeUI.Services
 Imports System.Windows.Forms
-Imports System.ServiceModel.Dispatcher
 
 
 Namespace TALMEBEX.SystemAdminSchedulerProxyService
