@@ -101,8 +101,7 @@ Public Class SystemAdminSchedulerProxyService
             ' The replacement carries the original message and the original's inner exception, not
             ' the original itself. Its type and stack trace are lost, so callers cannot catch it
             ' as TimeoutException or CommunicationException.
-            Dim rethrowError As New Exception(ex.Message, ex.InnerException)
-            Throw rethrowError
+            Throw New Exception(ex.Message, ex.InnerException)
         End If
         Return mr
     End Function
@@ -128,20 +127,17 @@ Public Class SystemAdminSchedulerProxyService
                 mr = MsgBoxResult.Retry
             End If
         Else
-            Dim rethrowError As New Exception(ex.Message, ex.InnerException)
-            Throw rethrowError
+            Throw New Exception(ex.Message, ex.InnerException)
         End If
         Return mr
     End Function
 
     ''' <summary>
-    ''' Declared without a return type, so it returns Object, but it never returns because it always
-    ''' throws. Untyped faults come here and are reported without the connectivity dialog.
+    ''' Always throws. Untyped faults come here and are reported without the connectivity dialog.
     ''' </summary>
-    Private Function ReThrowException(ByVal ex As System.ServiceModel.FaultException)
-        Dim rethrowError As New Exception(ex.Message, ex.InnerException)
-        Throw rethrowError
-    End Function
+    Private Sub ReThrowException(ByVal ex As System.ServiceModel.FaultException)
+        Throw New Exception(ex.Message, ex.InnerException)
+    End Sub
 
     ''' <summary>
     ''' Turns a typed service fault into a plain Exception and always throws. The message joins the
@@ -184,11 +180,10 @@ Public Class SystemAdminSchedulerProxyService
     ''' </summary>
     Private Function GetCommunicationExceptionReason(ByVal ex As System.ServiceModel.CommunicationException) As String
         Dim text As String = String.Empty
-        Dim condition As Boolean = True
 
         ' Select Case True: the first Case whose TypeOf test holds wins. A derived exception type
         ' must therefore sit above any base type that is also listed.
-        Select Case condition
+        Select Case True
             Case TypeOf ex Is System.ServiceModel.ActionNotSupportedException
                 text = "The action related to the operation invoked does not match any action of operations in the server."
             Case TypeOf ex Is System.ServiceModel.AddressAccessDeniedException
