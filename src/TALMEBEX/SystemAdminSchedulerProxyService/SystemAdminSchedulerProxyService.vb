@@ -332,7 +332,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return ds
     End Function
@@ -415,7 +414,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return masterScheduleDS
     End Function
@@ -490,7 +488,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return masterScheduleDS
     End Function
@@ -565,7 +562,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return templateDS
     End Function
@@ -636,7 +632,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return templateDS
     End Function
@@ -710,7 +705,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return ds
     End Function
@@ -801,7 +795,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return ds
     End Function
@@ -887,7 +880,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return masterScheduleDS
     End Function
@@ -971,7 +963,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return ds
     End Function
@@ -1051,7 +1042,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return ds
     End Function
@@ -1135,7 +1125,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return ds
     End Function
@@ -1221,7 +1210,6 @@ Public Class SystemAdminSchedulerProxyService
                     CloseApplication()
                 End If
             End If
-        Finally
         End Try
         Return masterScheduleDS
     End Function
