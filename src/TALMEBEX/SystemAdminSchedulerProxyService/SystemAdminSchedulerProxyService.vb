@@ -35,7 +35,7 @@ Public Class SystemAdminSchedulerProxyService
     ''' operations dereference it without a null check, so calling them before injection ends in a
     ''' NullReferenceException that is rethrown as a plain Exception.
     ''' </summary>
-    Dim _workitem As WorkItem
+    Private _workitem As WorkItem
     Private _isConnected As Boolean
     ''' <summary>
     ''' Name of an endpoint configuration in the application config, passed to the client
@@ -640,7 +640,7 @@ Public Class SystemAdminSchedulerProxyService
     ''' Loads the processing standards. Only the session is sent; no clinic is involved.
     ''' </summary>
     Public Function GetProcessingStandards() As TALMEBEX.Services.SystemAdministration.BusinessObjects.ProcessingStandardsDataSetEntity Implements ISystemAdminSchedulerProxyService.GetProcessingStandards
-        Dim sessionId As Guid
+        Dim sessionID As Guid
         Dim objClient As SystemAdminSchedulerServiceClient
         Dim ds As ProcessingStandardsDataSetEntity = Nothing
         objClient = New SystemAdminSchedulerServiceClient(_endPoint)
